@@ -209,6 +209,15 @@ Partial Public Class FormMain
         InitializeComponent()
     End Sub
 
+    ' Inside the form, Left and Right name its position properties; these hand the string calls on.
+    Private Shadows Function Left(ByVal str As String, ByVal length As Integer) As String
+        Return Strings.Left(str, length)
+    End Function
+
+    Private Shadows Function Right(ByVal str As String, ByVal length As Integer) As String
+        Return Strings.Right(str, length)
+    End Function
+
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

@@ -1,0 +1,23 @@
+Public Class StartTests
+
+    <Fact>
+    Public Sub StartOpensTheMainWindowWithTheSavedPositionAndSiderealTime()
+        Dim Shown = OnUi(Function(W)
+                             W.Button1.PerformClick()
+                             Dim Position As FormShow = CType(Application.OpenForms("FormShow"), FormShow)
+                             Return Tuple.Create(W.Text, Position.MaskedTextBoxRA.Text, Position.MaskedTextBoxSD.Text)
+                         End Function)
+        Assert.EndsWith(" - Version 15.0", Shown.Item1)
+        Assert.Equal("14:06:11.0", Shown.Item2)
+        Assert.Equal("14:07:53.0", Shown.Item3)
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheVersion()
+        Dim Version = OnUi(Function(W)
+                               W.ButtonAbout.PerformClick()
+                               Return CType(Application.OpenForms("FormAbout"), FormAbout).LabelVersion.Text
+                           End Function)
+        Assert.StartsWith(FormMain.V, Version)
+    End Sub
+End Class
