@@ -383,4 +383,14 @@ OpenError:
         End If
     End Sub
 
+    ' Mono's SerialPort never raises DataReceived on Linux, so under Mono the buffer timers hand
+    ' each open port's waiting bytes to the DataReceived handlers.
+    Private Sub TimerCheckBuffer_MonoRead(ByVal sender As System.Object, ByVal e As EventArgs) Handles TimerCheckBuffer.Tick
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso SerialPort1.IsOpen AndAlso SerialPort1.BytesToRead > 0 Then SerialPort1_DataReceived(SerialPort1, Nothing)
+    End Sub
+
+    Private Sub TimerCheckBuffer2_MonoRead(ByVal sender As System.Object, ByVal e As EventArgs) Handles TimerCheckBuffer2.Tick
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso SerialPort2.IsOpen AndAlso SerialPort2.BytesToRead > 0 Then SerialPort2_DataReceived(SerialPort2, Nothing)
+    End Sub
+
 End Class

@@ -2,9 +2,10 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartOpensTheMainWindowWithTheSavedPositionAndSiderealTime()
+        Restart()
         Dim Shown = OnUi(Function(W)
                              W.Button1.PerformClick()
-                             Dim Position As FormShow = CType(Application.OpenForms("FormShow"), FormShow)
+                             Dim Position As FormShow = Global.GaltaRo.My.MyProject.Forms.FormShow
                              Return Tuple.Create(W.Text, Position.MaskedTextBoxRA.Text, Position.MaskedTextBoxSD.Text)
                          End Function)
         Assert.EndsWith(" - Version 15.0", Shown.Item1)
@@ -16,7 +17,7 @@ Public Class StartTests
     Public Sub AboutShowsTheVersion()
         Dim Version = OnUi(Function(W)
                                W.ButtonAbout.PerformClick()
-                               Return CType(Application.OpenForms("FormAbout"), FormAbout).LabelVersion.Text
+                               Return Global.GaltaRo.My.MyProject.Forms.FormAbout.LabelVersion.Text
                            End Function)
         Assert.StartsWith(FormMain.V, Version)
     End Sub
