@@ -37,11 +37,14 @@ Partial Public Class FormMain
             .AltAzAuto = CheckBoxAutoAlAz.Checked
             .NeedUpgrade = False
 
-            ' determine if PierSide is True for "West" & False for "East"
-            If AP_SOP = "West" Then
-                .PierSide = True
+            ' Stored as FormMain_Load reads it: "Auto" while the position window's Auto button is
+            ' checked, else the side in AP_SOP.
+            If FormShow.RadioButtonAuto.Checked Then
+                .PierSide = "Auto"
+            ElseIf AP_SOP = "West" Then
+                .PierSide = "West"
             Else
-                .PierSide = False
+                .PierSide = "East"
             End If
 
             .Save()

@@ -121,7 +121,7 @@ Partial Public Class FormMain
                         End If
                         Download_1st_read = False
                     End If
-                    Exit Sub
+                    Continue For
                 End If
 
                 ' A trailing EOT byte (Chr(4)) starts a download session. All three "first" flags
@@ -136,7 +136,7 @@ Partial Public Class FormMain
                     Download_1st_erase = True
                     Download_count = 0
                     StatusLabel.Text = "Download"
-                    Exit Sub
+                    Continue For
                 End If
 
                 'Check for version
@@ -588,7 +588,7 @@ Partial Public Class FormMain
                         If Mid(LX200_command, Beg + 4, 1) = "#" Then
                             I = Mid(LX200_command, Beg + 3, 1)
                             If I < 10 Then
-                                ComboBoxLX200baud.SelectedItem = I
+                                ComboBoxLX200baud.SelectedIndex = I
                                 Outdata = "1"
                                 LX200_Send()
                                 ButtonConnect.PerformClick()
@@ -600,9 +600,9 @@ Partial Public Class FormMain
                     If Mid(LX200_command, Beg, 3) = ":SC" Then
                         If Right(LX200_command, 1) = "#" Then
                             Remove_Space()
-                            ' Nine characters, including the '#' of the MM/DD/YY# form. Setting
-                            ' DateSet stops ":GC#" from reading the system clock.
-                            LX200_currentdate = Mid(LX200_command, Beg + I, 9)
+                            ' Eight characters, the MM/DD/YY form without its '#'. Setting DateSet
+                            ' stops ":GC#" from reading the system clock.
+                            LX200_currentdate = Mid(LX200_command, Beg + I, 8)
                             If AP_Long = True Then
                                 ' The long-format reply is two space-filled fields, each ending in
                                 ' '#'.
@@ -686,7 +686,7 @@ Partial Public Class FormMain
                             Remove_Space()
                             ' Setting TimeSet below stops ":GL#" from replacing this value with
                             ' the clock.
-                            LX200_localtime = Mid(LX200_command, Beg + I, 9)
+                            LX200_localtime = Mid(LX200_command, Beg + I, 8)
                             Outdata = "1"
                             LX200_Send()
                             TimeSet = True
@@ -743,7 +743,7 @@ Partial Public Class FormMain
                     If Mid(LX200_command, Beg, 3) = ":Ss" Then
                         If Right(LX200_command, 1) = "#" Then
                             Remove_Space()
-                            LX200_larger_size_limit = Mid(LX200_command, I + 3, 3) & "'#"
+                            LX200_larger_size_limit = Mid(LX200_command, Beg + I, 3) & "'#"
                             Outdata = "1"
                             LX200_Send()
                         End If

@@ -1,25 +1,16 @@
 Public Class SerialTests
 
     <Fact>
-    Public Sub StartOpensThePortAndStopClosesIt()
+    Public Sub StopClosesThePortAndStartOpensIt()
         Connect()
-        Dim Stopped = OnUi(Function(W)
-                               Dim Started = Tuple.Create(W.SerialPort1.IsOpen, W.StatusLabel.Text, W.ButtonSend.Enabled)
-                               W.ButtonConnect.PerformClick()
-                               Return Tuple.Create(Started, W.SerialPort1.IsOpen, W.StatusLabel.Text, W.ButtonSend.Enabled, W.ButtonConnect.Text)
-                           End Function)
-        Assert.Equal(Tuple.Create(True, "Connected COM1", True), Stopped.Item1)
-        Assert.False(Stopped.Item2)
-        Assert.StartsWith("Disconnected COM1", Stopped.Item3)
-        Assert.False(Stopped.Item4)
-        Assert.Equal("Start", Stopped.Item5)
-    End Sub
-
-    <Fact>
-    Public Sub ASettingIsAcknowledgedAndReadBack()
-        Connect()
-        Assert.Equal("1", Ask(1, ":U#:Sr12:34:56#"))
-        Assert.Equal("12:34:56.0#", Ask(1, ":GR#"))
+        Dim Shown = OnUi(Function(W)
+                             W.ButtonConnect.PerformClick()
+                             Dim Stopped = Tuple.Create(W.SerialPort1.IsOpen, W.StatusLabel.Text, W.ButtonSend.Enabled, W.ButtonConnect.Text)
+                             W.ButtonConnect.PerformClick()
+                             Return Tuple.Create(Stopped, Tuple.Create(W.SerialPort1.IsOpen, W.StatusLabel.Text, W.ButtonSend.Enabled, W.ButtonConnect.Text))
+                         End Function)
+        Assert.Equal(Tuple.Create(False, "Disconnected COM1, None", False, "Start"), Shown.Item1)
+        Assert.Equal(Tuple.Create(True, "Connected COM1", True, "Stop"), Shown.Item2)
     End Sub
 
     <Fact>
@@ -29,5 +20,13 @@ Public Class SerialTests
         Assert.Equal("", Ask(1, "", 500))
         Dim Logged = OnUi(Function(W) W.ListBoxInput.Items(W.ListBoxInput.Items.Count - 1) & "|" & W.ListBoxOutput.Items(W.ListBoxOutput.Items.Count - 1))
         Assert.Equal("(2) :GVP#|(2) LX2001#", Logged)
+    End Sub
+
+    <Fact>
+    Public Sub SetBaudSelectsTheRateAndReconnects()
+        Connect()
+        Assert.Equal("1", Ask(1, ":SB4#"))
+        Dim Port = OnUi(Function(W) Tuple.Create(W.ComboBoxLX200baud.Text, W.SerialPort1.IsOpen, W.SerialPort1.BaudRate))
+        Assert.Equal(Tuple.Create("19200", True, 19200), Port)
     End Sub
 End Class

@@ -21,4 +21,19 @@ Public Class StartTests
                            End Function)
         Assert.StartsWith(FormMain.V, Version)
     End Sub
+
+    <Fact>
+    Public Sub TheSideOfPierChosenIsSavedAndRestoredByTheNextStart()
+        Restart()
+        OnUi(Function(W)
+                 W.Button1.PerformClick()
+                 Global.GaltaRo.My.MyProject.Forms.FormShow.RadioButtonWest.Checked = True
+                 Global.GaltaRo.My.MyProject.Forms.FormShow.ButtonSet.PerformClick()
+                 Return 0
+             End Function)
+        Restart(Keep:=True)
+        Assert.True(OnUi(Function(W) Global.GaltaRo.My.MyProject.Forms.FormShow.RadioButtonWest.Checked))
+        Connect()
+        Assert.Equal("West#", Ask(1, ":pS#"))
+    End Sub
 End Class
