@@ -171,6 +171,12 @@ OpenError:
         End If
     End Sub
 
+    Private Sub ButtonSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSend.Click
+        LX200_command = "<Send>"
+        Outdata = TextBoxSend.Text
+        LX200_Send()
+    End Sub
+
     Private Sub SerialPort1_DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
         InBufLen = SerialPort1.BytesToRead
         StatusLabel.Text = "DataReceived " & CStr(InBufLen)

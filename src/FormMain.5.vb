@@ -43,6 +43,10 @@ Partial Public Class FormMain
         End If
     End Sub
 
+    Private Sub CheckBoxAP_Long_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxAP_Long.Click
+        AP_Long = CheckBoxAP_Long.Checked
+    End Sub
+
 #End Region
 
 #Region "Get Sidereal Time and Side of Pier"

@@ -73,7 +73,6 @@ Public Module Program
     Public Function Ask(ByVal Port As Integer, ByVal Command As String, Optional ByVal Wait As Integer = 2000) As String
         Using Client As New SerialPort("client" & Port)
             Client.Open()
-            Client.DiscardInBuffer()
             Client.Write(Command)
             Dim Reply As String = ""
             Dim Quiet As Integer = 0
@@ -89,4 +88,9 @@ Public Module Program
             Return Reply
         End Using
     End Function
+
+    ''' <summary>Clicks a check box as a user does: Mono's CheckBox has no PerformClick.</summary>
+    Public Sub Click(ByVal Box As CheckBox)
+        GetType(CheckBox).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box, {EventArgs.Empty})
+    End Sub
 End Module
