@@ -1,30 +1,30 @@
 Imports System.IO.Ports
-Imports System.Threading
 
-' One emulator window serves every test, so they take turns.
+' The tests share the serial line stand-in and the display, so they take turns.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Starts the emulator once, as its own start does (My.MyApplication.Main, which makes FormMain's
-''' default instance the main window), on a thread of its own with a fresh settings folder, and
-''' runs the tests' steps on that window's thread.
+''' Starts the emulator as its own start does (My.MyApplication.Main, which makes FormMain's
+''' default instance the main window), on a thread of its own with a settings folder of the test
+''' run's, and runs the tests' steps on that window's thread.
 ''' </summary>
 Public Module Program
     Private Main As Form
+    Private Ui As Thread
 
     Public ReadOnly Property Window As FormMain
         Get
             SyncLock GetType(Program)
                 If Main Is Nothing OrElse Main.IsDisposed Then
                     Environment.SetEnvironmentVariable("XDG_DATA_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "GaltaRo.Tests." & Process.GetCurrentProcess().Id))
-                    Dim Ui As New Thread(Sub() Global.GaltaRo.My.MyApplication.Main(New String() {}))
+                    Ui = New Thread(Sub() Global.GaltaRo.My.MyApplication.Main(New String() {}))
                     Ui.SetApartmentState(ApartmentState.STA)
                     Ui.IsBackground = True
                     Ui.Start()
                     Main = Nothing
                     While Main Is Nothing
                         Thread.Sleep(50)
-                        Main = Application.OpenForms("FormMain")
+                        Main = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) TypeOf F Is FormMain AndAlso Not F.IsDisposed)
                     End While
                     ' Load ends by clearing the status line.
                     While Not Main.IsHandleCreated OrElse CStr(Main.Invoke(Function() CType(Main, FormMain).StatusLabel.Text)) <> ""
@@ -42,7 +42,15 @@ Public Module Program
     ''' </summary>
     Public Sub Restart(Optional ByVal Keep As Boolean = False)
         SyncLock GetType(Program)
-            If Main IsNot Nothing AndAlso Not Main.IsDisposed Then Main.Invoke(Sub() Main.Close())
+            If Main IsNot Nothing AndAlso Not Main.IsDisposed Then
+                Main.Invoke(Sub()
+                                Main.Close()
+                                ' The position and About windows would keep the thread going.
+                                Application.ExitThread()
+                            End Sub)
+            End If
+            ' Two threads that use the X display at once can lose each other's events and hang.
+            If Ui IsNot Nothing Then Ui.Join()
             Main = Nothing
             If Not Keep Then Global.GaltaRo.My.MySettings.Default.Reset()
         End SyncLock
@@ -54,25 +62,41 @@ Public Module Program
         Return CType(W.Invoke(Function() Steps(W)), T)
     End Function
 
-    ''' <summary>Starts COM1, and Port2 as the second port, unless just these are open already.</summary>
+    ''' <summary>The position window, FormShow's default instance: call it on the window's thread.</summary>
+    Public Function Position() As FormShow
+        Return Global.GaltaRo.My.MyProject.Forms.FormShow
+    End Function
+
+    ''' <summary>Asks each command on port 1 in turn and hands back the replies.</summary>
+    Public Function Replies(ByVal ParamArray Commands As String()) As String()
+        Return Commands.Select(Function(Command) Ask(1, Command)).ToArray()
+    End Function
+
+    ''' <summary>Runs a step on the window's thread.</summary>
+    Public Sub Perform(ByVal Steps As Action(Of FormMain))
+        Dim W As FormMain = Window
+        W.Invoke(Sub() Steps(W))
+    End Sub
+
+    ''' <summary>Starts COM1, and Port2 as the second port; open ports are stopped first.</summary>
     Public Sub Connect(Optional ByVal Port2 As String = "None")
-        OnUi(Function(W)
-                 If W.SerialPort1.IsOpen AndAlso W.SerialPort2.IsOpen = (Port2 <> "None") Then Return 0
-                 If W.SerialPort1.IsOpen Then W.ButtonConnect.PerformClick()
-                 W.ComboBoxCom.SelectedItem = "COM1"
-                 W.ComboBoxCom2.SelectedItem = Port2
-                 W.ButtonConnect.PerformClick()
-                 Return 0
-             End Function)
+        Perform(Sub(W)
+                    If W.SerialPort1.IsOpen Then W.ButtonConnect.PerformClick()
+                    W.ComboBoxCom.SelectedItem = "COM1"
+                    W.ComboBoxCom2.SelectedItem = Port2
+                    W.ButtonConnect.PerformClick()
+                End Sub)
     End Sub
 
     ''' <summary>
     ''' Writes Command to the client end of port N's line (client1, client2 of stubs/serial/line)
     ''' and reads what comes back there: all that arrives until the line is quiet.
     ''' </summary>
-    Public Function Ask(ByVal Port As Integer, ByVal Command As String, Optional ByVal Wait As Integer = 2000) As String
+    Public Function Ask(ByVal Port As Integer, ByVal Command As String, Optional ByVal Wait As Integer = 5000) As String
         Using Client As New SerialPort("client" & Port)
             Client.Open()
+            ' Whatever came too late for an earlier ask is dropped, unless this ask only listens.
+            If Command <> "" Then Client.DiscardInBuffer()
             Client.Write(Command)
             Dim Reply As String = ""
             Dim Quiet As Integer = 0
@@ -89,8 +113,32 @@ Public Module Program
         End Using
     End Function
 
-    ''' <summary>Clicks a check box as a user does: Mono's CheckBox has no PerformClick.</summary>
-    Public Sub Click(ByVal Box As CheckBox)
-        GetType(CheckBox).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box, {EventArgs.Empty})
+    ''' <summary>Clicks a check box or label as a user does: they have no PerformClick.</summary>
+    Public Sub Click(ByVal Target As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {EventArgs.Empty})
     End Sub
+
+    ''' <summary>
+    ''' Clicks Button on the window's thread without waiting, then answers the modal dialog it opens
+    ''' (titled Title) through Steps, on that thread as well.
+    ''' </summary>
+    Public Sub Answer(ByVal Button As Button, ByVal Title As String, ByVal Steps As Action(Of Form))
+        Window.BeginInvoke(New Action(AddressOf Button.PerformClick))
+        Dim Dialog As Form = Nothing
+        While Dialog Is Nothing
+            Thread.Sleep(50)
+            Dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Text = Title AndAlso F.Visible)
+        End While
+        Dialog.Invoke(Sub() Steps(Dialog))
+    End Sub
+
+    ''' <summary>The control inside Parent, at any depth, of type T whose text is Text.</summary>
+    Public Function Inside(Of T As Control)(ByVal Parent As Control, ByVal Text As String) As T
+        For Each C As Control In Parent.Controls
+            If TypeOf C Is T AndAlso C.Text = Text Then Return CType(C, T)
+            Dim Found As T = Inside(Of T)(C, Text)
+            If Found IsNot Nothing Then Return Found
+        Next
+        Return Nothing
+    End Function
 End Module
