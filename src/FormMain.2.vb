@@ -113,9 +113,10 @@ Partial Public Class FormMain
         LX200_ra = My.Settings.RA
         LX200_alt = My.Settings.AL
         LX200_az = My.Settings.AZ
-        ' Default replies carry the trailing '#' that LX200 responses end with.
+        ' Default replies carry the trailing '#' that LX200 responses end with. The local time
+        ' has none: :Ga# and :GL# add it.
         LX200_currentdate = "2/18/21#"
-        LX200_localtime = "9:15:30#"
+        LX200_localtime = "9:15:30"
         LX200_UTCoffset = "+04#"
         LX200_lat = My.Settings.LAT
         LX200_lon = My.Settings.LON

@@ -216,7 +216,7 @@ Partial Public Class FormMain
                     'LX200 get altitude
                     If Right(LX200_command, 4) = ":GA#" Then Outdata = LX200_alt : LX200_Send()
                     'LX200 get local time
-                    If Right(LX200_command, 4) = ":Ga#" Then Outdata = LX200_localtime : LX200_Send()
+                    If Right(LX200_command, 4) = ":Ga#" Then Outdata = LX200_localtime & "#" : LX200_Send()
                     'LX200 get brighter limit
                     If Right(LX200_command, 4) = ":Gb#" Then Outdata = LX200_brighter_limit : LX200_Send()
                     'LX200 get calendar date
@@ -752,7 +752,7 @@ Partial Public Class FormMain
                     If Mid(LX200_command, Beg, 3) = ":SS" Then
                         If Right(LX200_command, 1) = "#" Then
                             Remove_Space()
-                            LX200_sideraltime = Mid(LX200_command, Beg + I, 9)
+                            LX200_sideraltime = Mid(LX200_command, Beg + I, 8) & ".0"
                             ' The value is copied into TextBoxFSD, which ":GS#" returns while
                             ' CheckBoxFSD is checked.
                             TextBoxFSD.Text = LX200_sideraltime
@@ -764,7 +764,7 @@ Partial Public Class FormMain
                     If Mid(LX200_command, Beg, 3) = ":St" Then
                         If Right(LX200_command, 1) = "#" Then
                             Remove_Space()
-                            LX200_lat = Mid(LX200_command, Beg + I, 7)
+                            LX200_lat = Mid(LX200_command, Beg + I, 6) & ":00#"
                             Outdata = "1"
                             LX200_Send()
                         End If

@@ -30,6 +30,12 @@ Public Class Lx200Tests
         Assert.Equal("12/24/26#", Ask(1, ":GC#"))
         Assert.Equal("1", Ask(1, ":U#:SL21:05:09#"))
         Assert.Matches("^21:05:09\.[0-9]#$", Ask(1, ":GL#"))
+        Assert.Equal("21:05:09#", Ask(1, ":Ga#"))
+        Assert.Equal({"1", "01:02:03.0#"}, Replies(":SS01:02:03#", ":GS#"))
+        ' The next start reads the saved sidereal time by the fixed positions of HH:MM:SS.T.
+        Restart(Keep:=True)
+        Connect()
+        Assert.Equal("01:02:03.0#", Ask(1, ":GS#"))
     End Sub
 
     <Fact>
@@ -38,6 +44,9 @@ Public Class Lx200Tests
         Assert.Equal("110", Ask(1, ":Sr08:07:53.0#:Sd+00*00:00#:MS#"))
         Assert.Matches("^[+-]00\*00:0[0-9]#$", Ask(1, ":GA#"))
         Assert.Matches("^\+(269\*59:5[0-9]|270\*00:0[0-9])#$", Ask(1, ":GZ#"))
+        ' On the meridian at latitude 40*10: 90 - 40*10 + 10 degrees high.
+        Assert.Equal("1110", Ask(1, ":St+40*10#:Sr14:07:53.0#:Sd+10*00:00#:MS#"))
+        Assert.Matches("^\+59\*(49:59|50:00)#$", Ask(1, ":GA#"))
         Perform(Sub(W) Click(W.CheckBoxFSD))
         Assert.Equal("110", Ask(1, ":Sz090*00:00#:Sa+00*00#:MS#"))
         Dim Now = Hours(Ask(1, ":GS#"))
