@@ -34,7 +34,6 @@ Partial Class FormAbout
         Me.LabelName.Location = New System.Drawing.Point(12, 15)
         Me.LabelName.Name = "LabelName"
         Me.LabelName.TabIndex = 0
-        Me.LabelName.Text = "GARVITOR, LX200, AGF & ML Emulator"
         Me.LabelName.UseMnemonic = False
         '
         'LabelVersion

@@ -38,12 +38,15 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub AboutShowsTheVersion()
-        Dim Version = OnUi(Function(W)
-                               W.ButtonAbout.PerformClick()
-                               Return Global.GaltaRo.My.MyProject.Forms.FormAbout.LabelVersion.Text
-                           End Function)
-        Assert.StartsWith(FormMain.V, Version)
+    Public Sub AboutShowsTheNameAndTheVersion()
+        Dim Shown = OnUi(Function(W)
+                             W.ButtonAbout.PerformClick()
+                             Dim About = Global.GaltaRo.My.MyProject.Forms.FormAbout
+                             Return {About.LabelName.Text, About.LabelVersion.Text, W.Text}
+                         End Function)
+        ' The name is the main window's title before the version.
+        Assert.StartsWith(Shown(0) & " - ", Shown(2))
+        Assert.StartsWith(FormMain.V, Shown(1))
     End Sub
 
     <Fact>
