@@ -5,31 +5,28 @@ Imports System.IO.Ports
 
 ''' <summary>
 ''' Starts the emulator as its own start does (My.MyApplication.Main, which makes FormMain's
-''' default instance the main window), on a thread of its own with a settings folder of the test
-''' run's, and runs the tests' steps on that window's thread.
+''' default instance the main window), with a settings folder of the test run's, and runs the
+''' tests' steps on that window's thread. One window thread serves the whole run and runs each
+''' start in turn: Windows Forms under Mono, used from one thread after another, loses timer ticks
+''' and can crash.
 ''' </summary>
 Public Module Program
     Private Main As Form
     Private Ui As Thread
+    ' A control made on the window thread, to reach that thread while no window of the emulator is up.
+    Private Keeper As Control
+    Private ReadOnly Starting As New AutoResetEvent(False)
+    ' Set while no Main runs on the window thread.
+    Private ReadOnly Ended As New ManualResetEvent(True)
+    ' Counts the starts, so that a step meant for one start does nothing in a later one.
+    Private Starts As Integer
 
     Public ReadOnly Property Window As FormMain
         Get
             SyncLock GetType(Program)
                 If Main Is Nothing OrElse Main.IsDisposed Then
-                    Environment.SetEnvironmentVariable("XDG_DATA_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "GaltaRo.Tests." & Process.GetCurrentProcess().Id))
-                    Ui = New Thread(Sub() Global.GaltaRo.My.MyApplication.Main(New String() {}))
-                    Ui.SetApartmentState(ApartmentState.STA)
-                    Ui.IsBackground = True
-                    Ui.Start()
-                    Main = Nothing
-                    While Main Is Nothing
-                        Thread.Sleep(50)
-                        Main = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) TypeOf F Is FormMain AndAlso Not F.IsDisposed)
-                    End While
-                    ' Load ends by clearing the status line.
-                    While Not Main.IsHandleCreated OrElse CStr(Main.Invoke(Function() CType(Main, FormMain).StatusLabel.Text)) <> ""
-                        Thread.Sleep(50)
-                    End While
+                    Finish()
+                    Start()
                 End If
                 Return CType(Main, FormMain)
             End SyncLock
@@ -37,21 +34,74 @@ Public Module Program
     End Property
 
     ''' <summary>
-    ''' Closes the running emulator (its ports close with it), puts the settings back to their
-    ''' defaults unless Keep is set, and starts it anew.
+    ''' Runs Main until its window is up, Load is done (it ends by clearing the status line) and its
+    ''' message loop still runs: a quit that an earlier start's Application.Exit posted can end the
+    ''' next loop at once, and then Main is started again.
+    ''' </summary>
+    Private Sub Start()
+        If Ui Is Nothing Then
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "GaltaRo.Tests." & Process.GetCurrentProcess().Id))
+            Ui = New Thread(Sub()
+                                Keeper = New Control()
+                                Keeper.CreateControl()
+                                Do
+                                    Starting.WaitOne()
+                                    Global.GaltaRo.My.MyApplication.Main(New String() {})
+                                    ' A start's windows end with it, as with its process (the
+                                    ' thread's default instances would outlive it).
+                                    Global.GaltaRo.My.MyProject.Forms.FormShow = Nothing
+                                    Global.GaltaRo.My.MyProject.Forms.FormAbout = Nothing
+                                    Ended.Set()
+                                Loop
+                            End Sub)
+            Ui.SetApartmentState(ApartmentState.STA)
+            Ui.IsBackground = True
+            Ui.Start()
+            SpinWait.SpinUntil(Function() Keeper IsNot Nothing AndAlso Keeper.IsHandleCreated)
+        End If
+        Main = Nothing
+        While Main Is Nothing
+            Starts += 1
+            Ended.Reset()
+            Starting.Set()
+            Do
+                Thread.Sleep(50)
+                Dim Found = Keeper.BeginInvoke(New Func(Of Form)(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) TypeOf F Is FormMain AndAlso Not F.IsDisposed AndAlso CType(F, FormMain).StatusLabel.Text = "")))
+                If WaitHandle.WaitAny({Found.AsyncWaitHandle, Ended}) = 0 Then Main = CType(Keeper.EndInvoke(Found), Form)
+            Loop Until Main IsNot Nothing OrElse Ended.WaitOne(0)
+        End While
+    End Sub
+
+    ''' <summary>
+    ''' Closes the running emulator (its ports close with it) and waits until its Main has returned.
+    ''' A message loop can outlive its window when the quit that Application.Exit posts is lost, so
+    ''' then the loop is ended here.
+    ''' </summary>
+    Private Sub Finish()
+        If Ended.WaitOne(0) Then Return
+        Dim This As Integer = Starts
+        Keeper.BeginInvoke(New Action(Sub()
+                                          If Starts <> This Then Return
+                                          If Not Main.IsDisposed Then
+                                              Main.Close()
+                                          Else
+                                              ' The quit goes to the main form's window while it
+                                              ' names one, and that window is gone.
+                                              Global.GaltaRo.My.MyProject.Application.ApplicationContext.MainForm = Nothing
+                                              Application.ExitThread()
+                                          End If
+                                      End Sub))
+        Ended.WaitOne()
+        Main = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Closes the running emulator, puts the settings back to their defaults unless Keep is set,
+    ''' and starts it anew.
     ''' </summary>
     Public Sub Restart(Optional ByVal Keep As Boolean = False)
         SyncLock GetType(Program)
-            If Main IsNot Nothing AndAlso Not Main.IsDisposed Then
-                Main.Invoke(Sub()
-                                Main.Close()
-                                ' The position and About windows would keep the thread going.
-                                Application.ExitThread()
-                            End Sub)
-            End If
-            ' Two threads that use the X display at once can lose each other's events and hang.
-            If Ui IsNot Nothing Then Ui.Join()
-            Main = Nothing
+            Finish()
             If Not Keep Then Global.GaltaRo.My.MySettings.Default.Reset()
         End SyncLock
     End Sub

@@ -73,13 +73,21 @@ Public Class WindowTests
                                      End Function)
         Assert.Equal({"01:02:03.0#", "+45*30:00#"}, Replies(":Gr#", ":GZ#"))
         Assert.Matches("^[0-2][0-9]:[0-5][0-9]:[0-5][0-9]\.[0-9]$", OnUi(Function(W) Position.MaskedTextBoxSD.Text))
-        Dim Saved = IO.Path.Combine(IO.Path.GetTempPath(), "GaltaRo.Tests.position.txt")
+        ' The dialogs list a folder of the test's own: Mono's file dialog makes thumbnails of the
+        ' images in the folder it lists, and pressing Open while it does can hang.
+        Dim Folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "GaltaRo.Tests.position")).FullName
+        Dim Saved = IO.Path.Combine(Folder, "position.txt")
         IO.File.Delete(Saved)
+        Perform(Sub(W)
+                    Shown.SaveFileDialog1.InitialDirectory = Folder
+                    Shown.OpenFileDialog1.InitialDirectory = Folder
+                End Sub)
         Answer(Shown.ButtonSave, "Save As", Sub(D)
                                                 Inside(Of ComboBox)(D, "EMpos.txt").Text = Saved
                                                 Inside(Of Button)(D, "Save").PerformClick()
                                             End Sub)
-        SpinWait.SpinUntil(Function() IO.File.Exists(Saved), 5000)
+        ' The status line is set after the file is closed.
+        SpinWait.SpinUntil(Function() OnUi(Function(W) W.StatusLabel.Text) = "Position saved to '" & Saved & "'", 5000)
         Assert.Equal("01:02:03.0", IO.File.ReadLines(Saved).First())
         Perform(Sub(W) Position.MaskedTextBoxRA.Text = "05:05:05.0")
         Answer(Shown.ButtonRestore, "Open", Sub(D)
