@@ -20,6 +20,8 @@ Public Module Program
     Private ReadOnly Ended As New ManualResetEvent(True)
     ' Counts the starts, so that a step meant for one start does nothing in a later one.
     Private Starts As Integer
+    ' What ended the window thread, until a call that waits for that thread throws it.
+    Private Failed As Exception
 
     Public ReadOnly Property Window As FormMain
         Get
@@ -40,24 +42,33 @@ Public Module Program
     ''' </summary>
     Private Sub Start()
         If Ui Is Nothing Then
-            Environment.SetEnvironmentVariable("XDG_DATA_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "GaltaRo.Tests." & Process.GetCurrentProcess().Id))
+            Ended.Reset()
             Ui = New Thread(Sub()
-                                Keeper = New Control()
-                                Keeper.CreateControl()
-                                Do
-                                    Starting.WaitOne()
-                                    Global.GaltaRo.My.MyApplication.Main(New String() {})
-                                    ' A start's windows end with it, as with its process (the
-                                    ' thread's default instances would outlive it).
-                                    Global.GaltaRo.My.MyProject.Forms.FormShow = Nothing
-                                    Global.GaltaRo.My.MyProject.Forms.FormAbout = Nothing
+                                ' What the thread throws would end it without a word: it is kept
+                                ' for the call that waits, and the next start makes a new thread.
+                                Try
+                                    Keeper = New Control()
+                                    Keeper.CreateControl()
                                     Ended.Set()
-                                Loop
+                                    Do
+                                        Starting.WaitOne()
+                                        Global.GaltaRo.My.MyApplication.Main(New String() {})
+                                        ' A start's windows end with it, as with its process (the
+                                        ' thread's default instances would outlive it).
+                                        Global.GaltaRo.My.MyProject.Forms.FormShow = Nothing
+                                        Global.GaltaRo.My.MyProject.Forms.FormAbout = Nothing
+                                        Ended.Set()
+                                    Loop
+                                Catch Ex As Exception
+                                    Failed = Ex
+                                    Ended.Set()
+                                End Try
                             End Sub)
             Ui.SetApartmentState(ApartmentState.STA)
             Ui.IsBackground = True
             Ui.Start()
-            SpinWait.SpinUntil(Function() Keeper IsNot Nothing AndAlso Keeper.IsHandleCreated)
+            Ended.WaitOne()
+            Rethrow()
         End If
         Main = Nothing
         While Main Is Nothing
@@ -69,7 +80,17 @@ Public Module Program
                 Dim Found = Keeper.BeginInvoke(New Func(Of Form)(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) TypeOf F Is FormMain AndAlso Not F.IsDisposed AndAlso CType(F, FormMain).StatusLabel.Text = "")))
                 If WaitHandle.WaitAny({Found.AsyncWaitHandle, Ended}) = 0 Then Main = CType(Keeper.EndInvoke(Found), Form)
             Loop Until Main IsNot Nothing OrElse Ended.WaitOne(0)
+            Rethrow()
         End While
+    End Sub
+
+    ''' <summary>Throws what ended the window thread, with it inside, once.</summary>
+    Private Sub Rethrow()
+        Dim Ex As Exception = Interlocked.Exchange(Failed, Nothing)
+        If Ex Is Nothing Then Return
+        Ui = Nothing
+        Main = Nothing
+        Throw New InvalidOperationException("The emulator's window thread ended: " & Ex.GetBaseException().Message, Ex)
     End Sub
 
     ''' <summary>
@@ -78,6 +99,7 @@ Public Module Program
     ''' then the loop is ended here.
     ''' </summary>
     Private Sub Finish()
+        Rethrow()
         If Ended.WaitOne(0) Then Return
         Dim This As Integer = Starts
         Keeper.BeginInvoke(New Action(Sub()
@@ -93,6 +115,7 @@ Public Module Program
                                       End Sub))
         Ended.WaitOne()
         Main = Nothing
+        Rethrow()
     End Sub
 
     ''' <summary>
