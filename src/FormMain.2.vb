@@ -50,6 +50,7 @@ Partial Public Class FormMain
         ComboBoxCom.SelectedIndex = indexselected
 
         strnum = My.Settings.ComPort2
+        indexselected = 0
         For x = 0 To ComboBoxCom2.Items.Count - 1
             If (strnum = ComboBoxCom2.Items.Item(x)) Then indexselected = x
         Next

@@ -178,17 +178,25 @@ OpenError:
     End Sub
 
     Private Sub SerialPort1_DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
-        InBufLen = SerialPort1.BytesToRead
-        StatusLabel.Text = "DataReceived " & CStr(InBufLen)
-        ' Appends rather than replaces, so a command split across several events builds up until
-        ' the timer consumes it.
-        Indata = Indata & SerialPort1.ReadExisting
+        ' DataReceived runs on a thread of the port's own. What it reads is added on the window's
+        ' thread, where the timers take the buffers and swap them.
+        Dim Count As Integer = SerialPort1.BytesToRead, Received As String = SerialPort1.ReadExisting
+        BeginInvoke(Sub()
+                        InBufLen = Count
+                        StatusLabel.Text = "DataReceived " & CStr(InBufLen)
+                        ' Appends rather than replaces, so a command split across several events
+                        ' builds up until the timer consumes it.
+                        Indata = Indata & Received
+                    End Sub)
     End Sub
 
     Private Sub SerialPort2_DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort2.DataReceived
-        InBufLen2 = SerialPort2.BytesToRead
-        StatusLabel.Text = "DataReceived2 " & CStr(InBufLen2)
-        Indata2 = Indata2 & SerialPort2.ReadExisting
+        Dim Count As Integer = SerialPort2.BytesToRead, Received As String = SerialPort2.ReadExisting
+        BeginInvoke(Sub()
+                        InBufLen2 = Count
+                        StatusLabel.Text = "DataReceived2 " & CStr(InBufLen2)
+                        Indata2 = Indata2 & Received
+                    End Sub)
     End Sub
 
     Private Sub LX200_Send()
@@ -270,7 +278,7 @@ OpenError:
                 ' Devices whose Status is not "OK" are left out of the list.
                 If Mngobj.GetPropertyValue("Status") <> "OK" Then I = 0
                 If I > 0 Then
-                    J = InStr(Str, ")")
+                    J = InStr(I, Str, ")")
                     PortName = Mid$(Str, I + 1, J - I - 1)
                     PortName = PortName & "     " & Mid$(Str, 1, I - 2)
                     SerialPortNameList.Add(PortName)
@@ -290,7 +298,8 @@ OpenError:
     ''
     Private Function GetLongestItemWidth(ByVal combo As ComboBox) As Integer
         ' The 1x1 bitmap exists only to get a Graphics object for measuring text.
-        Dim g As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+        Dim Canvas As New Bitmap(1, 1)
+        Dim g As Graphics = Graphics.FromImage(Canvas)
         Dim maxWidth As Integer
 
         ' Every item must be a String, or the loop cast fails.
@@ -298,6 +307,8 @@ OpenError:
             Dim itemWidth = CInt(g.MeasureString(item, combo.Font).Width)
             If (itemWidth > maxWidth) Then maxWidth = itemWidth
         Next
+        g.Dispose()
+        Canvas.Dispose()
 
         ' set widths adding space for vertical scroll bar if required
         If (combo.Items.Count > combo.MaxDropDownItems) Then maxWidth += System.Windows.Forms.SystemInformation.VerticalScrollBarWidth

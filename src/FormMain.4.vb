@@ -61,7 +61,7 @@ Partial Public Class FormMain
             Leftover = tempar(Temp_VIP)
             Temp_VIP = Temp_VIP - 1
         End If
-        If Temp_VIP > 0 Then
+        If Temp_VIP >= 0 Then
             For VIP = 0 To Temp_VIP
                 LX200_command = tempar(VIP)
                 ' Split removed the '#', so it is put back on colon commands because almost every
@@ -74,11 +74,11 @@ Partial Public Class FormMain
                 RespSent = False
 
                 ' While Download is True, every piece is treated as a download step rather than a
-                ' command. Only the first erase, write and read of a session go through
-                ' LX200_Send. Repeats write Outdata ("Y") straight to SerialPort1 and blank
+                ' command. An ACK ("D") and the first erase, write and read of a session go
+                ' through LX200_Send. Repeats write Outdata ("Y") straight to SerialPort1 and blank
                 ' LX200_command.
                 If Download = True Then
-                    If Left(LX200_command, 1) = Chr(6) Then Outdata = "D" : LX200_command = " <ACK>"
+                    If Left(LX200_command, 1) = Chr(6) Then Outdata = "D" : LX200_command = " <ACK>" : LX200_Send()
                     Outdata = "Y"
                     ' "I" ends download mode and clears the status text.
                     If Left(LX200_command, 1) = "I" Then LX200_command = " <Initialize>" : LX200_Send() : Download = False : StatusLabel.Text = ""
@@ -200,15 +200,15 @@ Partial Public Class FormMain
                     If Right(LX200_command, 3) = ":Q#" Then Outdata = "Stop all" & vbCr : LX200_Send()
                     If Right(LX200_command, 4) = ":Me#" Then Outdata = "Guide east" & vbCr : LX200_Send()
                     If Right(LX200_command, 4) = ":Mw#" Then Outdata = "Guide west" & vbCr : LX200_Send()
-                    ' CInt takes up to five characters after the code and needs digits. temphr,
-                    ' tempmin and tempsec only serve as scratch values here. For example,
-                    ' ":Te250#" replies "Guide east 250 ms".
-                    If Left(LX200_command, 3) = ":Te" And Right(LX200_command, 1) = "#" Then temphr = CInt(Mid(LX200_command, 4, 5)) : Outdata = "Guide east " & Format(temphr, "0 ms") & vbCr : LX200_Send()
-                    If Left(LX200_command, 3) = ":Tw" And Right(LX200_command, 1) = "#" Then tempmin = CInt(Mid(LX200_command, 4, 5)) : Outdata = "Guide west " & Format(tempmin, "0 ms") & vbCr : LX200_Send()
+                    ' Val takes the number in up to five characters after the code and stops at
+                    ' the '#' of a shorter one. temphr, tempmin and tempsec only serve as scratch
+                    ' values here. For example, ":Te250#" replies "Guide east 250 ms".
+                    If Left(LX200_command, 3) = ":Te" And Right(LX200_command, 1) = "#" Then temphr = Val(Mid(LX200_command, 4, 5)) : Outdata = "Guide east " & Format(temphr, "0 ms") & vbCr : LX200_Send()
+                    If Left(LX200_command, 3) = ":Tw" And Right(LX200_command, 1) = "#" Then tempmin = Val(Mid(LX200_command, 4, 5)) : Outdata = "Guide west " & Format(tempmin, "0 ms") & vbCr : LX200_Send()
                     ' Rotation takes up to three characters. For example, ":Re90#" replies "Rotate
                     ' east 90 deg".
-                    If Left(LX200_command, 3) = ":Re" And Right(LX200_command, 1) = "#" Then tempsec = CInt(Mid(LX200_command, 4, 3)) : Outdata = "Rotate east " & Format(tempsec, "0 deg") & vbCr : LX200_Send()
-                    If Left(LX200_command, 3) = ":Rw" And Right(LX200_command, 1) = "#" Then tempsec = CInt(Mid(LX200_command, 4, 3)) : Outdata = "Rotate west " & Format(tempsec, "0 deg") & vbCr : LX200_Send()
+                    If Left(LX200_command, 3) = ":Re" And Right(LX200_command, 1) = "#" Then tempsec = Val(Mid(LX200_command, 4, 3)) : Outdata = "Rotate east " & Format(tempsec, "0 deg") & vbCr : LX200_Send()
+                    If Left(LX200_command, 3) = ":Rw" And Right(LX200_command, 1) = "#" Then tempsec = Val(Mid(LX200_command, 4, 3)) : Outdata = "Rotate west " & Format(tempsec, "0 deg") & vbCr : LX200_Send()
                 End If
 
                 'LX200 commands processing
@@ -288,9 +288,9 @@ Partial Public Class FormMain
                         ' long-format fraction still comes from the clock.
                         If TimeSet = False Then LX200_localtime = Format(timenow.Hour, "00") & ":" & Format(timenow.Minute, "00") & ":" & Format(timenow.Second, "00")
                         If AP_Long = True Then
-                            ' The first digit of the millisecond count becomes the fraction. For
-                            ' example, 21:05:09 with 457 ms gives "21:05:09.4#".
-                            Outdata = LX200_localtime & "." & Mid(timenow.Millisecond, 1, 1) & "#"
+                            ' The tenths of the second become the fraction. For example, 21:05:09
+                            ' with 457 ms gives "21:05:09.4#", and with 57 ms "21:05:09.0#".
+                            Outdata = LX200_localtime & "." & (timenow.Millisecond \ 100) & "#"
                         Else
                             Outdata = LX200_localtime & "#"
                         End If
@@ -836,6 +836,7 @@ Partial Public Class FormMain
                             On Error Resume Next
                             I = -1
                             I = mystr
+                            On Error GoTo 0
                             If I > 0 And I < 5 Then
                                 Outdata = "1"
                             Else
@@ -852,6 +853,7 @@ Partial Public Class FormMain
                             On Error Resume Next
                             I = -1
                             I = mystr
+                            On Error GoTo 0
                             If I > 0 And I < 5 Then
                                 Outdata = "1"
                             Else

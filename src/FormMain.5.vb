@@ -89,8 +89,9 @@ Partial Public Class FormMain
 
             RAH = CInt(Mid$(LX200_ra, 1, 2))
             RAM = CInt(Mid$(LX200_ra, 4, 2))
-            RAS = CInt(Mid$(LX200_ra, 7, 4))
-            RASS = CInt(Mid$(LX200_ra, 10, 1))
+            RAS = CInt(Mid$(LX200_ra, 7, 2))
+            ' "HH:MM:SS#" holds no tenths digit, and Val of the empty text is 0.
+            RASS = Val(Mid$(LX200_ra, 10, 1))
 
             RA = RAH + (RAM / 60) + (RAS / 3600) + (RASS / 36000)
 

@@ -267,7 +267,7 @@ Partial Class FormShow
         '
         Me.MaskedTextBoxLat.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.MaskedTextBoxLat.Location = New System.Drawing.Point(12, 146)
-        Me.MaskedTextBoxLat.Mask = "+00*00:00"
+        Me.MaskedTextBoxLat.Mask = "#00*00:00"
         Me.MaskedTextBoxLat.Name = "MaskedTextBoxLat"
         Me.MaskedTextBoxLat.Size = New System.Drawing.Size(76, 22)
         Me.MaskedTextBoxLat.TabIndex = 33

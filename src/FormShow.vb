@@ -26,12 +26,14 @@ Public Class FormShow
             FormMain.LX200_az = "+" & Mid(FormMain.LX200_az, 3, 9)
         End If
         FormMain.TextBoxFSD.Text = MaskedTextBoxSD.Text
-        ' With Auto checked neither branch runs, so AP_SOP keeps its previous value.
         If RadioButtonEast.Checked Then
             FormMain.AP_SOP = "East"
         End If
         If RadioButtonWest.Checked Then
             FormMain.AP_SOP = "West"
+        End If
+        If RadioButtonAuto.Checked Then
+            FormMain.AP_SOP = "Auto"
         End If
     End Sub
 
@@ -57,8 +59,8 @@ Public Class FormShow
             sr.WriteLine(MaskedTextBoxLon.Text)
             sr.Close()
             OpenFileDialog1.FileName = SaveFileDialog1.FileName
+            FormMain.StatusLabel.Text = "Position saved to '" & PosFile & "'"
         End If
-        FormMain.StatusLabel.Text = "Position saved to '" & PosFile & "'"
     End Sub
 
     Private Sub ButtonRestore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRestore.Click

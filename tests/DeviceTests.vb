@@ -52,7 +52,7 @@ Public Class DeviceTests
     Public Sub TheAgfDomeAnswersItsCommands()
         Perform(Sub(W) Click(W.CheckBoxAGF))
         Assert.Equal(String.Join(vbCr, "AGF Dome Control v2.0  3-DEC-2019", "Debug On", "Emulator mode Off", "Stop all", "Stop east", "Guide west", "Guide east 250 ms", "Rotate west 90 deg") & vbCr,
-                     Ask(1, ":I#:D1#:E0#:Q#:Qe#:Mw#:Te00250#:Rw090#"))
+                     Ask(1, ":I#:D1#:E0#:Q#:Qe#:Mw#:Te250#:Rw90#"))
     End Sub
 
     <Fact>

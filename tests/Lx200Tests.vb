@@ -86,12 +86,19 @@ Public Class Lx200Tests
 
     <Fact>
     Public Sub AutoSideOfPierFollowsTheHourAngle()
-        Assert.Equal({"1East#", "1West#"}, Replies(":Sr12:00:00.0#:pS#", ":Sr16:00:00.0#:pS#"))
+        Assert.Equal({"1East#", "1West#"}, Replies(":Sr12:00:00#:pS#", ":Sr16:00:00.0#:pS#"))
         Perform(Sub(W)
                     W.Button1.PerformClick()
                     Position.RadioButtonEast.Checked = True
                 End Sub)
         Assert.Equal("East#", Ask(1, ":pS#"))
+        ' Auto, once set, stays chosen when the window is shown again.
+        Perform(Sub(W)
+                    Position.RadioButtonAuto.Checked = True
+                    Position.ButtonSet.PerformClick()
+                    W.Button1.PerformClick()
+                End Sub)
+        Assert.Equal("West#", Ask(1, ":pS#"))
     End Sub
 
     <Fact>

@@ -67,11 +67,12 @@ Public Class WindowTests
                                          W.Button1.PerformClick()
                                          Position.MaskedTextBoxRA.Text = "01:02:03.0"
                                          Position.MaskedTextBoxAZ.Text = "+045*30:00"
+                                         Position.MaskedTextBoxLat.Text = "-33*52:00"
                                          Position.ButtonSet.PerformClick()
                                          Position.ButtonUpdateST.PerformClick()
                                          Return Position()
                                      End Function)
-        Assert.Equal({"01:02:03.0#", "+45*30:00#"}, Replies(":Gr#", ":GZ#"))
+        Assert.Equal({"01:02:03.0#", "+45*30:00#", "-33*52:00#"}, Replies(":Gr#", ":GZ#", ":Gt#"))
         Assert.Matches("^[0-2][0-9]:[0-5][0-9]:[0-5][0-9]\.[0-9]$", OnUi(Function(W) Position.MaskedTextBoxSD.Text))
         ' The dialogs list a folder of the test's own: Mono's file dialog makes thumbnails of the
         ' images in the folder it lists, and pressing Open while it does can hang.
