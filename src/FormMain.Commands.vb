@@ -9,20 +9,18 @@ Partial Public Class FormMain
     ''' </summary>
     Private Sub CheckBuffer()
         Dim Leftover As String
-        Dim Temp_VIP As Integer
-        Dim VIP As Integer
-        Dim tempar() As String
+        Dim LastPiece As Integer
+        Dim PieceIndex As Integer
+        Dim Pieces() As String
         Dim hrs As Integer
         Dim mins As Integer
         Dim secs As Integer
         Dim secstr As String
         Dim totsecs As Long
-        Dim temphr As Integer
-        Dim tempmin As Integer
-        Dim tempsec As Integer
-        Dim max As Integer
-        Dim Etemp As Integer
-        Dim Edirection As String
+        Dim guidems As Integer
+        Dim rotatedeg As Integer
+        Dim degs As Integer
+        Dim decsign As String
         Dim sitelen As Integer
         Dim datenow As Date
         Dim timenow As Date
@@ -52,18 +50,18 @@ Partial Public Class FormMain
         End If
 
         ' Split drops the '#' terminators. For example, ":GR#:GD#:G" gives {":GR", ":GD", ":G"},
-        ' so ":G" is kept as Leftover and Temp_VIP becomes 1. When Indata ends in '#', the last
+        ' so ":G" is kept as Leftover and LastPiece becomes 1. When Indata ends in '#', the last
         ' element is an empty string and stays in range. That empty command matches nothing, and
         ' the length test before the input log keeps it out of the list.
-        tempar = Split(Indata, "#")
-        Temp_VIP = UBound(tempar)
+        Pieces = Split(Indata, "#")
+        LastPiece = UBound(Pieces)
         If Right(Indata, 1) <> "#" Then
-            Leftover = tempar(Temp_VIP)
-            Temp_VIP = Temp_VIP - 1
+            Leftover = Pieces(LastPiece)
+            LastPiece = LastPiece - 1
         End If
-        If Temp_VIP >= 0 Then
-            For VIP = 0 To Temp_VIP
-                LX200_command = tempar(VIP)
+        If LastPiece >= 0 Then
+            For PieceIndex = 0 To LastPiece
+                LX200_command = Pieces(PieceIndex)
                 ' Split removed the '#', so it is put back on colon commands because almost every
                 ' handler checks for a trailing '#'. Pieces that do not start with ':', such as
                 ' download bytes, stay bare.
@@ -201,14 +199,13 @@ Partial Public Class FormMain
                     If Right(LX200_command, 4) = ":Me#" Then Outdata = "Guide east" & vbCr : LX200_Send()
                     If Right(LX200_command, 4) = ":Mw#" Then Outdata = "Guide west" & vbCr : LX200_Send()
                     ' Val takes the number in up to five characters after the code and stops at
-                    ' the '#' of a shorter one. temphr, tempmin and tempsec only serve as scratch
-                    ' values here. For example, ":Te250#" replies "Guide east 250 ms".
-                    If Left(LX200_command, 3) = ":Te" And Right(LX200_command, 1) = "#" Then temphr = Val(Mid(LX200_command, 4, 5)) : Outdata = "Guide east " & Format(temphr, "0 ms") & vbCr : LX200_Send()
-                    If Left(LX200_command, 3) = ":Tw" And Right(LX200_command, 1) = "#" Then tempmin = Val(Mid(LX200_command, 4, 5)) : Outdata = "Guide west " & Format(tempmin, "0 ms") & vbCr : LX200_Send()
+                    ' the '#' of a shorter one. For example, ":Te250#" replies "Guide east 250 ms".
+                    If Left(LX200_command, 3) = ":Te" And Right(LX200_command, 1) = "#" Then guidems = Val(Mid(LX200_command, 4, 5)) : Outdata = "Guide east " & Format(guidems, "0 ms") & vbCr : LX200_Send()
+                    If Left(LX200_command, 3) = ":Tw" And Right(LX200_command, 1) = "#" Then guidems = Val(Mid(LX200_command, 4, 5)) : Outdata = "Guide west " & Format(guidems, "0 ms") & vbCr : LX200_Send()
                     ' Rotation takes up to three characters. For example, ":Re90#" replies "Rotate
                     ' east 90 deg".
-                    If Left(LX200_command, 3) = ":Re" And Right(LX200_command, 1) = "#" Then tempsec = Val(Mid(LX200_command, 4, 3)) : Outdata = "Rotate east " & Format(tempsec, "0 deg") & vbCr : LX200_Send()
-                    If Left(LX200_command, 3) = ":Rw" And Right(LX200_command, 1) = "#" Then tempsec = Val(Mid(LX200_command, 4, 3)) : Outdata = "Rotate west " & Format(tempsec, "0 deg") & vbCr : LX200_Send()
+                    If Left(LX200_command, 3) = ":Re" And Right(LX200_command, 1) = "#" Then rotatedeg = Val(Mid(LX200_command, 4, 3)) : Outdata = "Rotate east " & Format(rotatedeg, "0 deg") & vbCr : LX200_Send()
+                    If Left(LX200_command, 3) = ":Rw" And Right(LX200_command, 1) = "#" Then rotatedeg = Val(Mid(LX200_command, 4, 3)) : Outdata = "Rotate west " & Format(rotatedeg, "0 deg") & vbCr : LX200_Send()
                 End If
 
                 'LX200 commands processing
@@ -394,105 +391,105 @@ Partial Public Class FormMain
                     End If
                     'LX200 north movement
                     If Right(LX200_command, 4) = ":Mn#" Then
-                        Edirection = Mid(LX200_dec, 1, 1)
-                        Etemp = Mid(LX200_dec, 2, 2)
+                        decsign = Mid(LX200_dec, 1, 1)
+                        degs = Mid(LX200_dec, 2, 2)
                         mins = Mid(LX200_dec, 5, 2)
                         secs = Mid(LX200_dec, 8, 2)
                         ' A north step adds 5 arcseconds to the magnitude on the '+' side. For
                         ' example, "+45*30:58#" is 163858 s; adding 5 gives 163863 s, which is
                         ' rebuilt as "+45*31:03#".
-                        totsecs = (Etemp * 3600) + (mins * 60) + secs
+                        totsecs = (degs * 3600) + (mins * 60) + secs
                         If Mid(LX200_dec, 1, 1) = "+" Then
                             totsecs = totsecs + 5
-                            secs = totsecs - (Etemp * 3600) - (mins * 60)
+                            secs = totsecs - (degs * 3600) - (mins * 60)
                             If secs > 59 Then secs = secs - 60 : mins = mins + 1
-                            mins = (totsecs - (Etemp * 3600) - secs) / 60
-                            If mins > 59 Then mins = mins - 60 : Etemp = Etemp + 1
-                            Etemp = (totsecs - (mins * 60) - secs) / 3600
+                            mins = (totsecs - (degs * 3600) - secs) / 60
+                            If mins > 59 Then mins = mins - 60 : degs = degs + 1
+                            degs = (totsecs - (mins * 60) - secs) / 3600
                             ' Degrees are capped at 89 after the carry.
-                            If Etemp > 89 Then Etemp = 89
+                            If degs > 89 Then degs = 89
                         Else
                             totsecs = totsecs - 5
                             ' Crossing zero flips the sign. For example, "-00*00:03#" minus 5
                             ' gives -2, which becomes "+00*00:02#".
-                            If totsecs < 0 Then totsecs = totsecs * -1 : Edirection = "+"
-                            secs = totsecs - (Etemp * 3600) - (mins * 60)
+                            If totsecs < 0 Then totsecs = totsecs * -1 : decsign = "+"
+                            secs = totsecs - (degs * 3600) - (mins * 60)
                             If secs < 0 Then secs = secs + 60 : mins = mins - 1
-                            mins = (totsecs - (Etemp * 3600) - secs) / 60
-                            If mins < 0 Then mins = mins + 60 : Etemp = Etemp - 1
-                            Etemp = (totsecs - (mins * 60) - secs) / 3600
-                            If Etemp < 0 Then Etemp = 0
+                            mins = (totsecs - (degs * 3600) - secs) / 60
+                            If mins < 0 Then mins = mins + 60 : degs = degs - 1
+                            degs = (totsecs - (mins * 60) - secs) / 3600
+                            If degs < 0 Then degs = 0
                         End If
-                        LX200_dec = Edirection & Format(Etemp, "00") & "*" & Format(mins, "00") & ":" & Format(secs, "00") & "#"
+                        LX200_dec = decsign & Format(degs, "00") & "*" & Format(mins, "00") & ":" & Format(secs, "00") & "#"
                     End If
                     'LX200 south movement
                     If Right(LX200_command, 4) = ":Ms#" Then
-                        Edirection = Mid(LX200_dec, 1, 1)
-                        Etemp = Mid(LX200_dec, 2, 2)
+                        decsign = Mid(LX200_dec, 1, 1)
+                        degs = Mid(LX200_dec, 2, 2)
                         mins = Mid(LX200_dec, 5, 2)
                         secs = Mid(LX200_dec, 8, 2)
-                        totsecs = (Etemp * 3600) + (mins * 60) + secs
+                        totsecs = (degs * 3600) + (mins * 60) + secs
                         If Mid(LX200_dec, 1, 1) = "+" Then
                             totsecs = totsecs - 5
                             ' Mirror of the north case. For example, "+00*00:03#" becomes
                             ' "-00*00:02#".
-                            If totsecs < 0 Then totsecs = totsecs * -1 : Edirection = "-"
-                            secs = totsecs - (Etemp * 3600) - (mins * 60)
+                            If totsecs < 0 Then totsecs = totsecs * -1 : decsign = "-"
+                            secs = totsecs - (degs * 3600) - (mins * 60)
                             If secs < 0 Then secs = secs + 60 : mins = mins - 1
-                            mins = (totsecs - (Etemp * 3600) - secs) / 60
-                            If mins < 0 Then mins = mins + 60 : Etemp = Etemp - 1
-                            Etemp = (totsecs - (mins * 60) - secs) / 3600
-                            If Etemp < 0 Then Etemp = 0
+                            mins = (totsecs - (degs * 3600) - secs) / 60
+                            If mins < 0 Then mins = mins + 60 : degs = degs - 1
+                            degs = (totsecs - (mins * 60) - secs) / 3600
+                            If degs < 0 Then degs = 0
                         Else
                             totsecs = totsecs + 5
-                            secs = totsecs - (Etemp * 3600) - (mins * 60)
+                            secs = totsecs - (degs * 3600) - (mins * 60)
                             If secs > 59 Then secs = secs - 60 : mins = mins + 1
-                            mins = (totsecs - (Etemp * 3600) - secs) / 60
-                            If mins > 59 Then mins = mins - 60 : Etemp = Etemp + 1
-                            Etemp = (totsecs - (mins * 60) - secs) / 3600
-                            If Etemp > 89 Then Etemp = 89
+                            mins = (totsecs - (degs * 3600) - secs) / 60
+                            If mins > 59 Then mins = mins - 60 : degs = degs + 1
+                            degs = (totsecs - (mins * 60) - secs) / 3600
+                            If degs > 89 Then degs = 89
                         End If
-                        LX200_dec = Edirection & Format(Etemp, "00") & "*" & Format(mins, "00") & ":" & Format(secs, "00") & "#"
+                        LX200_dec = decsign & Format(degs, "00") & "*" & Format(mins, "00") & ":" & Format(secs, "00") & "#"
                     End If
                     'LX200 east movement
                     If Right(LX200_command, 4) = ":Me#" Then
-                        max = Mid(LX200_ra, 1, 2)
-                        hrs = Mid(LX200_ra, 4, 2)
-                        mins = Mid(LX200_ra, 7, 2)
+                        hrs = Mid(LX200_ra, 1, 2)
+                        mins = Mid(LX200_ra, 4, 2)
+                        secs = Mid(LX200_ra, 7, 2)
                         If Len(LX200_ra) > 9 Then secstr = Mid(LX200_ra, 9, 2) Else secstr = ""
                         ' An east step adds 5 to the third field and carries through 60, 60 and
                         ' 24. For example, "23:59:58#" becomes "00:00:03#".
-                        mins = mins + 5
-                        If mins > 59 Then
-                            mins = mins - 60
-                            hrs = hrs + 1
-                            If hrs > 59 Then
-                                hrs = hrs - 60
-                                max = max + 1
-                                If max > 23 Then max = max - 24
+                        secs = secs + 5
+                        If secs > 59 Then
+                            secs = secs - 60
+                            mins = mins + 1
+                            If mins > 59 Then
+                                mins = mins - 60
+                                hrs = hrs + 1
+                                If hrs > 23 Then hrs = hrs - 24
                             End If
                         End If
-                        LX200_ra = Format(max, "00") & ":" & Format(hrs, "00") & ":" & Format(mins, "00") & secstr & "#"
+                        LX200_ra = Format(hrs, "00") & ":" & Format(mins, "00") & ":" & Format(secs, "00") & secstr & "#"
                     End If
                     'LX200 west movement
                     If Right(LX200_command, 4) = ":Mw#" Then
-                        max = Mid(LX200_ra, 1, 2)
-                        hrs = Mid(LX200_ra, 4, 2)
-                        mins = Mid(LX200_ra, 7, 2)
+                        hrs = Mid(LX200_ra, 1, 2)
+                        mins = Mid(LX200_ra, 4, 2)
+                        secs = Mid(LX200_ra, 7, 2)
                         If Len(LX200_ra) > 9 Then secstr = Mid(LX200_ra, 9, 2) Else secstr = ""
                         ' A west step subtracts 5 and borrows the same way. For example,
                         ' "00:00:02#" becomes "23:59:57#".
-                        mins = mins - 5
-                        If mins < 0 Then
-                            mins = mins + 60
-                            hrs = hrs - 1
-                            If hrs < 0 Then
-                                hrs = hrs + 60
-                                max = max - 1
-                                If max < 0 Then max = max + 24
+                        secs = secs - 5
+                        If secs < 0 Then
+                            secs = secs + 60
+                            mins = mins - 1
+                            If mins < 0 Then
+                                mins = mins + 60
+                                hrs = hrs - 1
+                                If hrs < 0 Then hrs = hrs + 24
                             End If
                         End If
-                        LX200_ra = Format(max, "00") & ":" & Format(hrs, "00") & ":" & Format(mins, "00") & secstr & "#"
+                        LX200_ra = Format(hrs, "00") & ":" & Format(mins, "00") & ":" & Format(secs, "00") & secstr & "#"
                     End If
 
                     'LX200 set meridian
@@ -831,11 +828,11 @@ Partial Public Class FormMain
                     'LX200 set pulse rate adjust
                     If Mid(LX200_command, Beg, 3) = ":Lo" Then
                         If Right(LX200_command, 1) = "#" Then
-                            Dim mystr As String
-                            mystr = Mid(LX200_command, Beg + 3, 1)
+                            Dim digit As String
+                            digit = Mid(LX200_command, Beg + 3, 1)
                             On Error Resume Next
                             I = -1
-                            I = mystr
+                            I = digit
                             On Error GoTo 0
                             If I > 0 And I < 5 Then
                                 Outdata = "1"
@@ -848,11 +845,11 @@ Partial Public Class FormMain
                     'LX200 set guiding speed
                     If Mid(LX200_command, Beg, 3) = ":Ls" Then
                         If Right(LX200_command, 1) = "#" Then
-                            Dim mystr As String
-                            mystr = Mid(LX200_command, Beg + 3, 1)
+                            Dim digit As String
+                            digit = Mid(LX200_command, Beg + 3, 1)
                             On Error Resume Next
                             I = -1
-                            I = mystr
+                            I = digit
                             On Error GoTo 0
                             If I > 0 And I < 5 Then
                                 Outdata = "1"
@@ -931,9 +928,8 @@ Partial Public Class FormMain
                         If Right(LX200_command, 1) = "#" Then
                             ' The lookup matches the whole command text, including the space and
                             ' '#'. An unlisted key leaves Outdata empty before LX200_Send.
-                            Dim accum = LX200_command
                             Outdata = ""
-                            Select Case accum
+                            Select Case LX200_command
                                 Case ":EQ 0#" : Outdata = "3886 3918 Object#"
                                 Case ":EQ 3918#" : Outdata = "3934 3966 Solar System#"
                                 Case ":EQ 3966#" : Outdata = "3982 0 Mercury#"
@@ -1243,7 +1239,7 @@ Partial Public Class FormMain
                     RespCount = RespCount + 1
                     GroupBoxOutput.Text = OutputBoxText & RespCount
                 End If
-            Next VIP
+            Next PieceIndex
             ' The unterminated tail becomes the new buffer and is completed by the next read.
             Indata = Leftover
             InBufLen = Leftover.Length
