@@ -54,7 +54,6 @@ Partial Public Class FormMain
     Public Sub GetSiderealTime()
         Dim Julian As Double
         Dim SiderealTimeDouble As Double
-        Dim utl As Util = New Util
         SiderealTimeDouble = 0.0
         SiteLongitude = utl.DMSToDegrees(LX200_lon)
         ' West longitudes become negative, so east is positive from here on.
@@ -95,9 +94,9 @@ Partial Public Class FormMain
 
             RA = RAH + (RAM / 60) + (RAS / 3600) + (RASS / 36000)
 
-            Dim RA_DEG As Double = RAH + (RAM / 60) + (RAS / 3600)
+            Dim RA_Hours As Double = RAH + (RAM / 60) + (RAS / 3600)
             ' The hour angle is LST minus RA, wrapped so its sign decides the pier side below.
-            HA = HAScale(ST - RA_DEG)
+            HA = HAScale(ST - RA_Hours)
             HA_DEG = HA * 15.0
 
             ' A negative hour angle gives "West"; zero or positive gives "East".

@@ -20,7 +20,7 @@ Partial Public Class FormMain
         ' The label text is kept before the label is cleared.
         AP_GTO_Text = LabelGARVITOR.Text 'get and save initial label text
         LabelGARVITOR.Text = "" 'make initial label empty
-        Me.Text = Me.Text + " - Version 15.0"
+        Me.Text = Me.Text + " - " + V
 
         GetComPorts()
         For x = 0 To SerialPortNameList.Count - 1
